@@ -1,0 +1,40 @@
+-- The tables and the view that SODetail.aspx reads and updates (MariaDB).
+CREATE TABLE VS4TARN (
+  TARNCode VARCHAR(20) NOT NULL PRIMARY KEY,
+  TARNName VARCHAR(100),
+  TARNName2 VARCHAR(100)
+);
+
+CREATE TABLE VS4TSO (
+  TSODNo VARCHAR(20) NOT NULL PRIMARY KEY,
+  TSODTARNCode VARCHAR(20),
+  TSODCustomerName VARCHAR(100),
+  TSODCusAddress VARCHAR(255),
+  TSODDescription VARCHAR(255),
+  TSODContactNote VARCHAR(100),
+  TSODGrandTotal DECIMAL(18,2),
+  TSODInvoiceStatus INT NOT NULL DEFAULT 0,
+  TSODDeliveryStatus INT NOT NULL DEFAULT 0,
+  TSODConfirmStatus INT NOT NULL DEFAULT 0,
+  TSODApproveStatus INT NOT NULL DEFAULT 0,
+  TSODCancelStatus INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE VS4TSOB (
+  TSOBTSODNo VARCHAR(20) NOT NULL,
+  TSOBLn INT NOT NULL,
+  TSOBTPOSCode VARCHAR(20),
+  TSOBPrice DECIMAL(18,2),
+  TSOBUseDate DATE,
+  PRIMARY KEY (TSOBTSODNo, TSOBLn)
+);
+
+CREATE VIEW VS4VSO AS
+SELECT b.TSOBTSODNo, b.TSOBLn, b.TSOBTPOSCode, b.TSOBPrice, b.TSOBUseDate,
+       a.TARNName, a.TARNName2,
+       h.TSODTARNCode, h.TSODCustomerName, h.TSODCusAddress, h.TSODDescription, h.TSODContactNote,
+       h.TSODGrandTotal, h.TSODInvoiceStatus, h.TSODDeliveryStatus, h.TSODConfirmStatus,
+       h.TSODApproveStatus, h.TSODCancelStatus
+FROM VS4TSOB b
+JOIN VS4TSO h ON h.TSODNo = b.TSOBTSODNo
+LEFT JOIN VS4TARN a ON a.TARNCode = h.TSODTARNCode;
