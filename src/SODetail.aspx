@@ -6,7 +6,7 @@
 </head>
 <body>
     <form id="form1" runat="server">
-        <div id="ttDetail" runat="server">
+        <div id="ttDetail" runat="server" style="display:none">
             <asp:HiddenField ID="HDSoNo" runat="server" />
             <asp:TextBox ID="TextBox3" runat="server" ReadOnly="true" Text="SO No" />
             <asp:HyperLink ID="lSaleNo" runat="server" /><br />
@@ -36,7 +36,7 @@
             Cancel <asp:Label ID="lCancel" runat="server" />
             Confirm <asp:Label ID="lConfirm" runat="server" />
             Approve <asp:Label ID="lAppove" runat="server" /><br />
-            <asp:Button ID="Button3" runat="server" Text="Close" />
+            <asp:Button ID="Button3" runat="server" Text="Close" OnClientClick="document.getElementById('ttDetail').style.display='none'; return false;" />
             <asp:Button ID="Button2" runat="server" Text="Confirm" />
             <asp:Button ID="Button6" runat="server" Text="Cancel" />
             <asp:Button ID="Button7" runat="server" Text="Approve" />
@@ -66,6 +66,25 @@
             </Columns>
         </asp:GridView>
         <asp:GridView ID="GridView1" runat="server" Visible="false" />
+        <script type="text/javascript">
+            // Clicking a row of GV fills the detail panel and HDSoNo from that row's labels and shows the panel.
+            (function () {
+                var fields = { tPrice: 'lblPrice', tAmount: 'lblAmount', tGrandTotal: 'lblGrandTotal', tARCode: 'lblARCode',
+                    tARName: 'lblARName', tDate: 'lblDate', tAddress: 'lblAddress', tPhone: 'lblTel', tDescription: 'lblDescription',
+                    lDelivery: 'lblDelivery', lCancel: 'lblCancel', lConfirm: 'lblConfirm', lAppove: 'lblApprove', HDSoNo: 'lblNo' };
+                var grid = document.getElementById('GV');
+                for (var i = 1; grid && i < grid.rows.length; i++) {
+                    grid.rows[i].onclick = function () {
+                        for (var id in fields) {
+                            var text = this.querySelector('[id*="_' + fields[id] + '"]').textContent;
+                            var box = document.getElementById(id);
+                            if ('value' in box) box.value = text; else box.textContent = text;
+                        }
+                        document.getElementById('ttDetail').style.display = '';
+                    };
+                }
+            })();
+        </script>
     </form>
 </body>
 </html>
