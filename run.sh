@@ -76,6 +76,7 @@ start)
 test)
   install chromium chromium-driver
   tmp=$(mktemp -d)
+  trap 'kill $(jobs -p) 2>/dev/null; wait; rm -rf "$tmp"' EXIT
   cp -r src "$tmp/site"
   sed -i 's/Port=3310/Port=3311/' "$tmp/site/Web.config"
   serve "$tmp/site" "$tmp/data" 3311 8081

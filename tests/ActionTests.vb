@@ -14,8 +14,7 @@ Public Class ActionTests
         For Each hidden As Match In Regex.Matches(html, "name=""(__\w+)"" id=""\w+"" value=""([^""]*)""")
             form(hidden.Groups(1).Value) = hidden.Groups(2).Value
         Next
-        Dim url = ListTests.Url & "?SOMID=SO001&TSOBPOSName=Room&TSOBUseDate=" & useDate & "&IndexRow=2&TSOBTPOSCode=" & product
-        Dim response = ListTests.Client.PostAsync(url, New FormUrlEncodedContent(form)).Result
+        Dim response = ListTests.Client.PostAsync(ListTests.PageUrl(product, useDate), New FormUrlEncodedContent(form)).Result
         Assert.True(response.IsSuccessStatusCode, response.Content.ReadAsStringAsync().Result)
         Return response
     End Function
@@ -51,7 +50,7 @@ Public Class ActionTests
                              "--disable-component-update", "--disable-sync", "--no-first-run",
                              "--user-data-dir=" & Directory.CreateTempSubdirectory().FullName)
         Using driver As New ChromeDriver(ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), options)
-            driver.Navigate().GoToUrl(ListTests.Url & "?SOMID=SO008&TSOBTPOSCode=P06&TSOBPOSName=Boat&TSOBUseDate=01-04-2026")
+            driver.Navigate().GoToUrl(ListTests.PageUrl("P06", "01-04-2026"))
             Assert.False(driver.FindElement(By.Id("ttDetail")).Displayed)
             driver.FindElement(By.XPath("//tr[.//span[text()='SO008']]")).Click()
             Assert.True(driver.FindElement(By.Id("ttDetail")).Displayed)

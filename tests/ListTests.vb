@@ -7,11 +7,15 @@ Public Class ListTests
     Public Shared ReadOnly Url As String = Environment.GetEnvironmentVariable("SODETAIL_URL")
     Public Shared ReadOnly Client As New HttpClient
 
-    ' The page's HTML for a product (omitted when Nothing) on a dd-mm-yyyy date.
-    Public Shared Function GetPage(ByVal product As String, ByVal useDate As String) As String
+    ' The page's address for a product (omitted when Nothing) on a dd-mm-yyyy date.
+    Public Shared Function PageUrl(ByVal product As String, ByVal useDate As String) As String
         Dim query = "?SOMID=SO001&TSOBPOSName=Room&TSOBUseDate=" & useDate & "&IndexRow=2"
         If product IsNot Nothing Then query &= "&TSOBTPOSCode=" & product
-        Dim response = Client.GetAsync(Url & query).Result
+        Return Url & query
+    End Function
+
+    Public Shared Function GetPage(ByVal product As String, ByVal useDate As String) As String
+        Dim response = Client.GetAsync(PageUrl(product, useDate)).Result
         Dim html = response.Content.ReadAsStringAsync().Result
         Assert.True(response.IsSuccessStatusCode, html)
         Return html
