@@ -9,7 +9,7 @@ top=$PWD
 export PATH="$top/stubs:$PATH"
 trap 'kill $(jobs -p) 2>/dev/null; wait' EXIT
 
-install() {
+install_and_build() {
   local need="" p
   for p in mono-complete mono-fastcgi-server4 nginx-light mariadb-server "$@"; do
     dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
@@ -68,13 +68,13 @@ CONF
 
 case "${1:-}" in
 start)
-  install
+  install_and_build
   serve "$top/src" "$top/data" 3310 8080
   echo "Serving http://127.0.0.1:8080/SODetail.aspx?SOMID=SO001&TSOBTPOSCode=P01&TSOBPOSName=Room&TSOBUseDate=05-01-2026 (Ctrl-C stops)"
   wait
   ;;
 test)
-  install chromium chromium-driver
+  install_and_build chromium chromium-driver curl
   tmp=$(mktemp -d)
   trap 'kill $(jobs -p) 2>/dev/null; wait; rm -rf "$tmp"' EXIT
   cp -r src "$tmp/site"
