@@ -27,14 +27,9 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbCommand
         Friend ReadOnly Inner As New MySqlCommand
-        Private _connection As OleDbConnection
 
-        Public Property Connection As OleDbConnection
-            Get
-                Return _connection
-            End Get
+        Public WriteOnly Property Connection As OleDbConnection
             Set(ByVal value As OleDbConnection)
-                _connection = value
                 Inner.Connection = value.Inner
             End Set
         End Property
