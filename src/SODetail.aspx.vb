@@ -29,7 +29,7 @@ Public Class SODetail
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Session("ConnString") = ConnStr
-        lSaleNo.Text = Request.QueryString("SOMID")
+        lSaleNo.Text = Server.HtmlEncode(Request.QueryString("SOMID"))
         lSaleNo.NavigateUrl = "SaleOrder.aspx?SONO=" & Request.QueryString("SOMID")
         bPdtCode = Request.QueryString("TSOBTPOSCode")
         bPdtName = Request.QueryString("TSOBPOSName")

@@ -38,6 +38,7 @@ Public Class ListTests
         Assert.DoesNotContain(">SO003<", html)
         Assert.DoesNotContain(">SO004<", html)
         Assert.Contains("<a id=""lSaleNo"" href=""SaleOrder.aspx?SONO=SO001"">SO001</a>", html)
+        Assert.Contains(">SO&lt;1&gt;</a>", Client.GetStringAsync(Url & "?SOMID=SO%3C1%3E&TSOBUseDate=05-01-2026").Result)
 
         Dim open = Row(html, "SO001")
         Assert.Equal("1,000.50", Label(open, "lblPrice"))
