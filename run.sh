@@ -81,6 +81,7 @@ test)
   sed -i 's/Port=3310/Port=3311/' "$tmp/site/Web.config"
   serve "$tmp/site" "$tmp/data" 3311 8081
   mariadb --no-defaults -S "$tmp/data/sock" -uroot vs4 <tests/seed.sql
+  mariadb --no-defaults -S "$tmp/data/sock" -uroot -e 'SET GLOBAL max_connections=20'
   url=http://127.0.0.1:8081/SODetail.aspx
   for i in $(seq 60); do
     [ "$(curl -s -o /dev/null -w '%{http_code}' "$url?TSOBUseDate=05-01-2026")" = 200 ] && break

@@ -75,6 +75,8 @@ Public Class SODetail
         Dim dv As DataView = ds.Tables("VS4VSO").DefaultView
         GV.DataSource = dv
         GV.DataBind()
+        cn.Close()
+        cn = Nothing
     End Sub
     Private Sub UpdateCancelStatus()
         Dim cn As New OleDbConnection

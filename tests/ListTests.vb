@@ -62,4 +62,12 @@ Public Class ListTests
         Dim html = GetPage(Nothing, "05-01-2026")
         Assert.DoesNotContain("_lblNo_", html)
     End Sub
+
+    <Fact>
+    Public Sub EachLoadGivesItsConnectionBack()
+        ' run.sh test lets the database take 20 connections at most.
+        For i = 1 To 25
+            GetPage(Nothing, "05-01-2026")
+        Next
+    End Sub
 End Class
