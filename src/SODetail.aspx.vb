@@ -61,7 +61,6 @@ Public Class SODetail
         Dim tmps() As String
         Dim bdate As Date
         Dim cn As New OleDbConnection
-        Dim cmd As New OleDbCommand
         tmps = bDataUse.Split("/"c)
         bdate = vs4std.CTDATE(tmps(0) & "/" & tmps(1) & "/" & tmps(2))
         sql = " Select TSOBTSODNo,TSOBLn,TSOBPrice,TARNName2,TARNName,TSODInvoiceStatus,TSODDeliveryStatus,TSODConfirmStatus,TSODApproveStatus,TSODCancelStatus,TSOBUseDate,TSODCusAddress,TSODDescription,TSODContactNote,TSODTARNCode,TSODCustomerName,TSODGrandTotal  from VS4VSO" & _
@@ -141,7 +140,6 @@ Public Class SODetail
         cn.Open()
 
         Dim sql As String
-        Dim ct As Integer
         With cmd
             .Connection = cn
             .CommandType = CommandType.Text
@@ -186,7 +184,6 @@ Public Class SODetail
         cn.Open()
 
         Dim sql As String
-        Dim ct As Integer
         With cmd
             .Connection = cn
             .CommandType = CommandType.Text
@@ -211,8 +208,6 @@ Public Class SODetail
                 e.Row.Attributes.Add("onmouseout", "this.style.backgroundColor='#FFFFFF';")
             End If
             Dim Remark As Boolean = False
-            Dim Remark2 As Boolean = False
-            Dim Remark3 As Boolean = False
 
             Dim lbAmount As Label
             Dim lbCancel As Label = CType(e.Row.FindControl("lblCancel"), Label)
@@ -227,7 +222,6 @@ Public Class SODetail
             Dim lbLn As Label
             Dim lbARCode As Label
             Dim lbARName As Label
-            Dim lbUnit As Label
             Dim lbNo As Label
             Dim lbPrice As Label
             Dim lbDelivery As Label
