@@ -107,13 +107,12 @@ Public Class SODetail
         GridView1.DataSource = dv
         GridView1.DataBind()
 
-        GridView1.DataSource = dv
         rtnDate = ""
         For ct = 0 To GridView1.Rows.Count - 1
             If ct = 0 Then
                 rtnDate = GridView1.Rows(ct).Cells(6).Text.Trim
             Else
-                rtnDate = CStr(rtnDate.Trim & "," & GridView1.Rows(ct).Cells(6).Text.Trim)
+                rtnDate = rtnDate.Trim & "," & GridView1.Rows(ct).Cells(6).Text.Trim
             End If
 
         Next
