@@ -175,7 +175,7 @@ Public Class SODetail
         cn = Nothing
         Return CountProduct
     End Function
-    Private Sub UpdateAppove()
+    Private Sub UpdateApprove()
         Dim cn As New OleDbConnection
         Dim cmd As New OleDbCommand
 
@@ -412,7 +412,7 @@ Public Class SODetail
     Protected Sub Button7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button7.Click
         ScriptManager.RegisterStartupScript(Me, GetType(Page), Me.UniqueID, "", True)
         ttDetail.Visible = False
-        UpdateAppove()
+        UpdateApprove()
         Dim qStr As String = Request.Url.Query
         Server.Transfer("SODetail.aspx" & qStr)
     End Sub
