@@ -117,9 +117,9 @@ Public Class SODetail
 
         Next
 
-        Dim clic As New HttpCookie("MulDate")
-        clic.Value = rtnDate
-        Response.Cookies.Add(clic)
+        Dim cookie As New HttpCookie("MulDate")
+        cookie.Value = rtnDate
+        Response.Cookies.Add(cookie)
 
         sql = "UPDATE VS4TSO SET TSODCancelStatus=1"
         sql = sql & " WHERE TSODNO=?"
@@ -398,13 +398,13 @@ Public Class SODetail
         ScriptManager.RegisterStartupScript(Me, GetType(Page), Me.UniqueID, "", True)
         ttDetail.Visible = False
         UpdateCancelStatus()
-        Dim clic As New HttpCookie("iCancel")
-        clic.Value = 1
-        Response.Cookies.Add(clic)
+        Dim cookie As New HttpCookie("iCancel")
+        cookie.Value = 1
+        Response.Cookies.Add(cookie)
 
-        Dim clic2 As New HttpCookie("iRow")
-        clic2.Value = Request.QueryString("IndexRow")
-        Response.Cookies.Add(clic2)
+        Dim cookie2 As New HttpCookie("iRow")
+        cookie2.Value = Request.QueryString("IndexRow")
+        Response.Cookies.Add(cookie2)
 
         Dim qStr As String = Request.Url.Query
         Server.Transfer("SODetail.aspx" & qStr)
